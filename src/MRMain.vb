@@ -621,7 +621,7 @@ Public Class MRMain
         Dim flx As String
         Dim st1 As String
 
-        st1 = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase) & "\images"
+        st1 = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location), "images")
 
         fls = System.IO.Directory.GetFiles(st1)
 
@@ -640,7 +640,7 @@ Public Class MRMain
     Private Sub List_files_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles List_files.SelectedIndexChanged
         Dim gr1 As Graphics
         Dim fsx As String
-        fsx = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase) & "\images\" & List_files.SelectedItem
+        fsx = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location), "images", List_files.SelectedItem)
 
         If System.IO.File.Exists(fsx) = True Then
             P_Solution.Image = New Bitmap(fsx)

@@ -31,6 +31,30 @@ Module MRPieces
 
     End Function
 
+    ''' <summary>
+    ''' The trial file in the program's folder: the date of the first run on its first line, and
+    ''' the activation code on the second once MRCC_Frm has accepted one.
+    ''' </summary>
+    Public Function Trial_File() As String
+        Return System.IO.Path.Combine(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location), "MRRealPuzzle.txt")
+    End Function
+
+    ''' <summary>
+    ''' Returns -1 once the program is activated, 0 once the 30 days from the first run are over,
+    ''' and otherwise the days left. The first call writes the date of the first run.
+    ''' </summary>
+    Public Function CheckSize() As Integer
+        Dim lines() As String
+        Dim days As Integer
+
+        If System.IO.File.Exists(Trial_File) = False Then System.IO.File.WriteAllText(Trial_File, Date.Today.ToString("yyyy-MM-dd") & vbCrLf)
+        lines = System.IO.File.ReadAllLines(Trial_File)
+        If lines.Length > 1 AndAlso lines(1) = Xax() Then Return -1
+
+        days = 30 - DateDiff(DateInterval.Day, Date.ParseExact(lines(0), "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture), Date.Today)
+        Return Math.Max(0, Math.Min(30, days))
+    End Function
+
     Class PZ_Part
         ' hien thi vung chon hinh vuong chu nhat
         Public xds As Integer = 0 ' xdest

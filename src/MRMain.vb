@@ -602,7 +602,7 @@ Public Class MRMain
                 ptx = OrderG(ix) : flgx = ix + 1 : Exit For
             End If
         Next
-        If (flgx < OrderGMax) Then
+        If (flgx <= OrderGMax) Then
 
             For ix = flgx To OrderGMax
                 OrderG(ix - 1) = OrderG(ix)

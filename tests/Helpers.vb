@@ -63,6 +63,13 @@ Module Helpers
         Grid(m)(i, j).xds = x : Grid(m)(i, j).yds = y
     End Sub
 
+    ''' <summary>Puts every piece with its top left corner at x, y.</summary>
+    Sub Place_All(ByVal m As MRMain, ByVal x As Integer, ByVal y As Integer)
+        For Each p As PZ_Part In Grid(m)
+            p.xds = x : p.yds = y
+        Next
+    End Sub
+
     ''' <summary>A left click on the board at x, y.</summary>
     Sub Click(ByVal m As MRMain, ByVal x As Integer, ByVal y As Integer)
         GetType(Control).GetMethod("OnMouseDown", NP).Invoke(m.P_Game, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})

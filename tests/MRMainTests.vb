@@ -67,9 +67,7 @@ Public Class MRMainTests
     <Fact>
     Sub A_first_click_selects_the_top_piece_and_a_second_drops_its_centre_there()
         Dim m As MRMain = New_Puzzle(4)
-        For Each p As OrdX In Order(m).Take(4)
-            Place(m, p.x1, p.y1, 0, 0)
-        Next
+        Place_All(m, 0, 0)
         Click(m, 20, 20)
         Assert.Equal({1, 1}, {Field(m, "xs"), Field(m, "ys")})
         Assert.Equal(Color.Red.ToArgb(), DirectCast(m.P_Game.Image, Bitmap).GetPixel(20, 1).ToArgb())
@@ -129,9 +127,7 @@ Public Class MRMainTests
     <Fact>
     Sub Zoom_resizes_the_board_and_clicks_still_find_their_piece()
         Dim m As MRMain = New_Puzzle(4)
-        For Each p As OrdX In Order(m).Take(4)
-            Place(m, p.x1, p.y1, 0, 0)
-        Next
+        Place_All(m, 0, 0)
         Place(m, 0, 0, 160, 120)
         m.MMGame_Zoom150.PerformClick()
         Assert.Equal(New Size(480, 360), m.P_Game.Size)
@@ -154,15 +150,15 @@ Public Class MRMainTests
         m.MMGame_Zoom200.PerformClick()
         File_Answer = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".MRPZ")
         m.MMGame_SavePuzzle.PerformClick()
-        Dim saved As String = String.Join(" ", Grid(m).Cast(Of PZ_Part).Select(Function(p) p.xds & "," & p.yds & "," & p.top & p.bottom & p.left & p.right))
-        Dim drawn As String = String.Join(" ", Order(m).Take(9).Select(Function(o) o.x1 & o.y1))
+        Dim board = Function() String.Join(" ", Grid(m).Cast(Of PZ_Part).Select(Function(p) p.xds & "," & p.yds & "," & p.top & p.bottom & p.left & p.right)) &
+                               " / " & String.Join(" ", Order(m).Take(9).Select(Function(o) o.x1 & o.y1))
+        Dim saved As String = board()
 
         m.MMGame_Zoom100.PerformClick()
         m.MMGame_New.PerformClick()
         m.b_new_4.PerformClick()
         m.MMGame_OpenPuzzle.PerformClick()
-        Assert.Equal(saved, String.Join(" ", Grid(m).Cast(Of PZ_Part).Select(Function(p) p.xds & "," & p.yds & "," & p.top & p.bottom & p.left & p.right)))
-        Assert.Equal(drawn, String.Join(" ", Order(m).Take(9).Select(Function(o) o.x1 & o.y1)))
+        Assert.Equal(saved, board())
         Assert.Equal({200, 8}, {Field(m, "Zooms"), Field(m, "OrderGMax")})
         Assert.Equal(m.P_Game.Image.Width * 2, m.P_Game.Width)
     End Sub

@@ -28,6 +28,7 @@ Public Class MRMain
         ' With -1, loops over 0 To dimenx run zero times until a puzzle exists.
         dimenx = -1
         Zooms = 100
+        Randomize()
 
         Call Get_files()
         Panel_New.Visible = True
@@ -387,6 +388,7 @@ Public Class MRMain
         Rct1 = New Rectangle(p.xds - row, p.yds - ysr1, Bmp_buf.Width, Bmp_buf.Height)
 
         gr1.DrawImage(Bmp_buf, Rct1, 0, 0, Bmp_buf.Width, Bmp_buf.Height, GraphicsUnit.Pixel, attr1)
+        grS.Dispose() : grX.Dispose() : attr.Dispose() : attr1.Dispose()
 
     End Sub
     Sub Draw_Piece_Elipse(ByVal grX As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, ByVal cr As System.Drawing.Color, ByVal sx As Integer)
@@ -402,6 +404,8 @@ Public Class MRMain
         Dim yf As Integer
         Dim p As PZ_Part
 
+        ' The board has no picture and no pieces until a puzzle is made.
+        If P_Game.Image Is Nothing Then Exit Sub
         ' This maps control coordinates to board coordinates. In Fit mode it scales by image over
         ' control size. Otherwise it divides by the zoom, so at 150% a click at 300 becomes 200.
         If Zooms = 0 Then
@@ -865,6 +869,7 @@ Public Class MRMain
 
             x1.Close()
         Catch ex As Exception
+            If Not x1 Is Nothing Then x1.Close()
             MsgBox("Error loadgame")
         End Try
 

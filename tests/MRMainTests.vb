@@ -66,7 +66,11 @@ Public Class MRMainTests
 
     <Fact>
     Sub A_first_click_selects_the_top_piece_and_a_second_drops_its_centre_there()
-        Dim m As MRMain = New_Puzzle(4)
+        ' Before any puzzle there is nothing to select.
+        Dim m As MRMain = Start_Main()
+        Click(m, 20, 20)
+        Assert.False(Field(m, "CellSelected"))
+        m = New_Puzzle(4)
         Place_All(m, 0, 0)
         Click(m, 20, 20)
         Assert.Equal({1, 1}, {Field(m, "xs"), Field(m, "ys")})

@@ -81,11 +81,9 @@ Public Class MRMain
         ' Create, fill grid
 
         Dim cnt As Integer
-        Dim i, j, top, left, pw, ph As Integer
+        Dim i, j, pw, ph As Integer
         Dim xp, yp As Integer
-        Dim row, col As Integer
-        Dim xsr1 As Integer
-        Dim ysr1 As Integer
+        Dim row As Integer
         Dim temp As Integer
 
         Try
@@ -169,11 +167,8 @@ Public Class MRMain
             End If
 
 
-            ' Only the /3 values size the buffer. Row ends as Wid/3 and temp ends as Hei/3,
-            ' because the second assignment overwrites the first.
-            col = Grid(0, 0).Wid / 2
+            ' The buffers leave a third of a piece around it for the knobs.
             row = Grid(0, 0).Wid / 3
-            temp = Grid(0, 0).Hei / 2
             temp = Grid(0, 0).Hei / 3
 
             Bmp_buf = New Bitmap(Grid(0, 0).Wid + (row * 2), Grid(0, 0).Hei + (temp * 2))
@@ -235,7 +230,7 @@ Public Class MRMain
     End Sub
 
     Sub Puzzle_Paint(ByVal xs As Integer, ByVal ys As Integer)
-        Dim cnt, xp, yp, pp As Integer
+        Dim cnt, xp, yp As Integer
         gr1.Clear(Color.White)
         gr1.DrawRectangle(New Pen(Color.Black, 3), 0, 0, P_Solution.Image.Width - 2, P_Solution.Image.Height - 2)
 
@@ -273,12 +268,6 @@ Public Class MRMain
         Dim row As Integer
         Dim xsr1 As Integer
         Dim ysr1 As Integer
-        Dim xp2 As Integer
-        Dim yp2 As Integer
-        Dim wps As Integer
-        Dim hps As Integer
-        Dim ipH As Integer
-        Dim ipW As Integer
         Dim Rct1, Rct2 As Rectangle
         Dim attr, attr1 As System.Drawing.Imaging.ImageAttributes
         Dim grX As Graphics
@@ -486,12 +475,6 @@ Public Class MRMain
     Sub Set_Piece_Position(ByVal x1 As Integer, ByVal y1 As Integer, ByVal xa As Integer, ByVal ya As Integer)
 
         Dim p1 As PZ_Part
-        Dim cnt As Integer
-        Dim xs As Integer
-        Dim xy As Integer
-        Dim dx As Integer
-        Dim dy As Integer
-        Dim deltax, deltay As Integer
         Dim Wid1, Hei1 As Integer
 
         p1 = Grid(x1, y1)
@@ -513,13 +496,9 @@ Public Class MRMain
     End Sub
 
     Public Sub check_pieces()
-        Dim xaa As Integer
-        Dim xab As Integer
         Dim ix As Integer
         Dim jx As Integer
         Dim pix As PZ_Part
-
-        Dim Wid2, Hei2 As Integer
 
         For ix = 0 To dimenx
             For jx = 0 To dimeny
@@ -543,16 +522,11 @@ Public Class MRMain
     ''' </summary>
     Sub Attach_To_Others()
         Dim ix As Integer
-        Dim jx As Integer
-        Dim ai As Integer
         Dim flgx As Integer
         Dim ptx As OrdX
         Dim xrange As Integer
-        Dim yrange As Integer
         Dim deltax, deltay As Integer
-        Dim Wid2, Hei2 As Integer
         Dim xx, yy As Integer
-        Dim found As Boolean
 
         xrange = Grid(xs, ys).Hei / 4
         deltax = Grid(xs, ys).Wid
@@ -564,7 +538,6 @@ Public Class MRMain
             If xx < xrange And yy < xrange Then
                 Grid(xs, ys).xds = Grid(xs - 1, ys).xds + deltax
                 Grid(xs, ys).yds = Grid(xs - 1, ys).yds
-                found = True
             End If
         End If
         If xs < dimenx Then
@@ -573,26 +546,23 @@ Public Class MRMain
             If xx < xrange And yy < xrange Then
                 Grid(xs, ys).xds = Grid(xs + 1, ys).xds - deltax
                 Grid(xs, ys).yds = Grid(xs + 1, ys).yds
-                found = True
             End If
         End If
         If ys > 0 Then
-            xx = Math.Abs(Math.Abs(Grid(xs, ys - 1).xds - Grid(xs, ys).xds))
+            xx = Math.Abs(Grid(xs, ys - 1).xds - Grid(xs, ys).xds)
             yy = Math.Abs(Math.Abs(Grid(xs, ys - 1).yds - Grid(xs, ys).yds) - deltay)
             If xx < xrange And yy < xrange Then
                 Grid(xs, ys).xds = Grid(xs, ys - 1).xds
                 Grid(xs, ys).yds = Grid(xs, ys - 1).yds + deltay
-                found = True
             End If
         End If
         If ys < dimenx Then
-            xx = Math.Abs(Math.Abs(Grid(xs, ys + 1).xds - Grid(xs, ys).xds))
+            xx = Math.Abs(Grid(xs, ys + 1).xds - Grid(xs, ys).xds)
             yy = Math.Abs(Math.Abs(Grid(xs, ys + 1).yds - Grid(xs, ys).yds) - deltay)
 
             If xx < xrange And yy < xrange Then
                 Grid(xs, ys).xds = Grid(xs, ys + 1).xds
                 Grid(xs, ys).yds = Grid(xs, ys + 1).yds - deltay
-                found = True
             End If
 
         End If
@@ -758,7 +728,6 @@ Public Class MRMain
             swx.WriteLine("Zoom:" & Zooms)
             swx.WriteLine("Image Path:" & Path_image)
             swx.WriteLine("Pieces:" & OrderGMax)
-            Dim tipo As String = ""
             ' Each piece takes ten lines, written as Grid(j, i) with i outer. Load_Game reads them
             ' in the same order and count, so the two loops must stay in step.
             For i = 0 To dimenx
@@ -797,7 +766,6 @@ Public Class MRMain
         Dim st2 As String
         Dim st3 As String
         Dim gr_disegno As Graphics
-        Dim xd, yd As Integer
 
         Try
 
@@ -876,8 +844,6 @@ Public Class MRMain
     End Sub
 
     Private Sub MMGame_SavePuzzle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MMGame_SavePuzzle.Click
-        Dim filename As String
-        filename = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
         If MRSave1.ShowDialog = DialogResult.OK Then
             Call Save_Game(MRSave1.FileName)
         End If

@@ -83,8 +83,8 @@ Public Class MRMain
         Dim cnt As Integer
         Dim i, j, pw, ph As Integer
         Dim xp, yp As Integer
-        Dim row As Integer
-        Dim temp As Integer
+        Dim knob_w As Integer
+        Dim knob_h As Integer
 
         Try
 
@@ -168,11 +168,11 @@ Public Class MRMain
 
 
             ' The buffers leave a third of a piece around it for the knobs.
-            row = Grid(0, 0).Wid / 3
-            temp = Grid(0, 0).Hei / 3
+            knob_w = Grid(0, 0).Wid / 3
+            knob_h = Grid(0, 0).Hei / 3
 
-            Bmp_buf = New Bitmap(Grid(0, 0).Wid + (row * 2), Grid(0, 0).Hei + (temp * 2))
-            Bmp_mask = New Bitmap(Grid(0, 0).Wid + (row * 2), Grid(0, 0).Hei + (temp * 2))
+            Bmp_buf = New Bitmap(Grid(0, 0).Wid + (knob_w * 2), Grid(0, 0).Hei + (knob_h * 2))
+            Bmp_mask = New Bitmap(Grid(0, 0).Wid + (knob_w * 2), Grid(0, 0).Hei + (knob_h * 2))
 
 
             Call Resize_Picture(Zooms)
@@ -258,16 +258,16 @@ Public Class MRMain
     ''' yellow keyed out then leaves only the shape and its outline. Any picture pixel of exactly
     ''' Color.Yellow is dropped as well.
     ''' </summary>
-    Sub Paint_piece(ByVal x As Integer, ByVal y As Integer, ByVal cr As System.Drawing.Color, ByVal sx As Integer)
+    Sub Paint_piece(ByVal x As Integer, ByVal y As Integer, ByVal cr As System.Drawing.Color, ByVal pen_width As Integer)
         '--------------------------------------------------------------------
         '     Draws single piece of jigsaw puzzle onto Picture.Image
         '--------------------------------------------------------------------
 
         Dim p As PZ_Part
-        Dim col As Integer
-        Dim row As Integer
-        Dim xsr1 As Integer
-        Dim ysr1 As Integer
+        Dim half_w As Integer
+        Dim knob_w As Integer
+        Dim half_h As Integer
+        Dim knob_h As Integer
         Dim Rct1, Rct2 As Rectangle
         Dim attr, attr1 As System.Drawing.Imaging.ImageAttributes
         Dim grX As Graphics
@@ -278,12 +278,12 @@ Public Class MRMain
         p = Grid(x, y)  ' local handle for the piece
 
         ' Both the buffer margin and the knob size come from these values. For example, a 60x45
-        ' piece gives col 30, row 20, xsr1 22 and ysr1 15. The knob is then 20x15 and the buffer
-        ' is 100x75.
-        col = p.Wid / 2
-        row = p.Wid / 3
-        xsr1 = p.Hei / 2
-        ysr1 = p.Hei / 3
+        ' piece gives half_w 30, knob_w 20, half_h 22 and knob_h 15. The knob is then 20x15 and
+        ' the buffer is 100x75.
+        half_w = p.Wid / 2
+        knob_w = p.Wid / 3
+        half_h = p.Hei / 2
+        knob_h = p.Hei / 3
 
 
         grS = Graphics.FromImage(Bmp_mask)
@@ -291,73 +291,73 @@ Public Class MRMain
 
         grS.Clear(Color.Yellow)
 
-        grX.DrawImage(P_Solution.Image, New Rectangle(0, 0, Bmp_buf.Width, Bmp_buf.Height), New Rectangle(p.xsr - row, p.ysr - ysr1, Bmp_buf.Width, Bmp_buf.Height), GraphicsUnit.Pixel)
+        grX.DrawImage(P_Solution.Image, New Rectangle(0, 0, Bmp_buf.Width, Bmp_buf.Height), New Rectangle(p.xsr - knob_w, p.ysr - knob_h, Bmp_buf.Width, Bmp_buf.Height), GraphicsUnit.Pixel)
 
-        grS.FillRectangle(New SolidBrush(Color.White), row, ysr1, p.Wid, p.Hei)
-        grS.DrawRectangle(New Pen(cr, sx), row, ysr1, p.Wid, p.Hei)
+        grS.FillRectangle(New SolidBrush(Color.White), knob_w, knob_h, p.Wid, p.Hei)
+        grS.DrawRectangle(New Pen(cr, pen_width), knob_w, knob_h, p.Wid, p.Hei)
 
         ' Edge codes are 0 for a flat border, 1 for a tab and 2 for a hole. A tab is a white
         ' ellipse joined to the body in the margin. A hole is a yellow ellipse cut into the body.
         If (p.bottom = 1) Then
-            ' This centres the knob on the edge. With row 20 and col 30, xnew is 40, so the knob
-            ' spans 40 to 60 over a body that spans 20 to 80.
-            xnew = row + col - (row / 2)
-            ynew = ysr1 + p.Hei - 3
-            grS.FillEllipse(New SolidBrush(Color.White), New Rectangle(xnew, ynew, row, ysr1))
-            Draw_Piece_Elipse(grS, xnew, ynew, row, ysr1, cr, sx)
-            grS.FillRectangle(New SolidBrush(Color.White), New Rectangle(xnew, ynew - ysr1 + 3, row, ysr1))
+            ' This centres the knob on the edge. With knob_w 20 and half_w 30, xnew is 40, so the
+            ' knob spans 40 to 60 over a body that spans 20 to 80.
+            xnew = knob_w + half_w - (knob_w / 2)
+            ynew = knob_h + p.Hei - 3
+            grS.FillEllipse(New SolidBrush(Color.White), New Rectangle(xnew, ynew, knob_w, knob_h))
+            Draw_Piece_Elipse(grS, xnew, ynew, knob_w, knob_h, cr, pen_width)
+            grS.FillRectangle(New SolidBrush(Color.White), New Rectangle(xnew, ynew - knob_h + 3, knob_w, knob_h))
         End If
         If (p.bottom = 2) Then
-            xnew = row + col - (row / 2)
-            ynew = ysr1 + p.Hei - ysr1 + 3
-            grS.FillEllipse(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew, row, ysr1))
-            Draw_Piece_Elipse(grS, xnew, ynew, row, ysr1, cr, sx)
-            grS.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew + ysr1 - 2, row, ysr1))
+            xnew = knob_w + half_w - (knob_w / 2)
+            ynew = knob_h + p.Hei - knob_h + 3
+            grS.FillEllipse(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew, knob_w, knob_h))
+            Draw_Piece_Elipse(grS, xnew, ynew, knob_w, knob_h, cr, pen_width)
+            grS.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew + knob_h - 2, knob_w, knob_h))
         End If
 
         If (p.top = 1) Then
-            xnew = row + col - (row / 2)
+            xnew = knob_w + half_w - (knob_w / 2)
             ynew = 3
-            grS.FillEllipse(New SolidBrush(Color.White), New Rectangle(xnew, ynew, row, ysr1))
-            Draw_Piece_Elipse(grS, xnew, ynew, row, ysr1, cr, sx)
-            grS.FillRectangle(New SolidBrush(Color.White), New Rectangle(xnew, ynew + ysr1 - 2, row, ysr1))
+            grS.FillEllipse(New SolidBrush(Color.White), New Rectangle(xnew, ynew, knob_w, knob_h))
+            Draw_Piece_Elipse(grS, xnew, ynew, knob_w, knob_h, cr, pen_width)
+            grS.FillRectangle(New SolidBrush(Color.White), New Rectangle(xnew, ynew + knob_h - 2, knob_w, knob_h))
         End If
         If (p.top = 2) Then
-            xnew = row + col - (row / 2)
-            ynew = ysr1 - 3
-            grS.FillEllipse(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew, row, ysr1))
-            Draw_Piece_Elipse(grS, xnew, ynew, row, ysr1, cr, sx)
-            grS.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew - ysr1 + 3, row, ysr1))
+            xnew = knob_w + half_w - (knob_w / 2)
+            ynew = knob_h - 3
+            grS.FillEllipse(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew, knob_w, knob_h))
+            Draw_Piece_Elipse(grS, xnew, ynew, knob_w, knob_h, cr, pen_width)
+            grS.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew - knob_h + 3, knob_w, knob_h))
         End If
 
         If (p.left = 1) Then
             xnew = 3
-            ynew = ysr1 + xsr1 - (ysr1 / 2)
-            grS.FillEllipse(New SolidBrush(Color.White), New Rectangle(xnew, ynew, row, ysr1))
-            Draw_Piece_Elipse(grS, xnew, ynew, row, ysr1, cr, sx)
-            grS.FillRectangle(New SolidBrush(Color.White), New Rectangle(xnew + row - 2, ynew, row, ysr1))
+            ynew = knob_h + half_h - (knob_h / 2)
+            grS.FillEllipse(New SolidBrush(Color.White), New Rectangle(xnew, ynew, knob_w, knob_h))
+            Draw_Piece_Elipse(grS, xnew, ynew, knob_w, knob_h, cr, pen_width)
+            grS.FillRectangle(New SolidBrush(Color.White), New Rectangle(xnew + knob_w - 2, ynew, knob_w, knob_h))
         End If
         If (p.left = 2) Then
-            xnew = row - 3
-            ynew = ysr1 + xsr1 - (ysr1 / 2)
-            grS.FillEllipse(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew, row, ysr1))
-            Draw_Piece_Elipse(grS, xnew, ynew, row, ysr1, cr, sx)
-            grS.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(0, ynew, row, ysr1))
+            xnew = knob_w - 3
+            ynew = knob_h + half_h - (knob_h / 2)
+            grS.FillEllipse(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew, knob_w, knob_h))
+            Draw_Piece_Elipse(grS, xnew, ynew, knob_w, knob_h, cr, pen_width)
+            grS.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(0, ynew, knob_w, knob_h))
         End If
 
         If (p.right = 1) Then
-            xnew = row + p.Wid - 3
-            ynew = ysr1 + xsr1 - (ysr1 / 2)
-            grS.FillEllipse(New SolidBrush(Color.White), New Rectangle(xnew, ynew, row, ysr1))
-            Draw_Piece_Elipse(grS, xnew, ynew, row, ysr1, cr, sx)
-            grS.FillRectangle(New SolidBrush(Color.White), New Rectangle(xnew - row + 3, ynew, row, ysr1))
+            xnew = knob_w + p.Wid - 3
+            ynew = knob_h + half_h - (knob_h / 2)
+            grS.FillEllipse(New SolidBrush(Color.White), New Rectangle(xnew, ynew, knob_w, knob_h))
+            Draw_Piece_Elipse(grS, xnew, ynew, knob_w, knob_h, cr, pen_width)
+            grS.FillRectangle(New SolidBrush(Color.White), New Rectangle(xnew - knob_w + 3, ynew, knob_w, knob_h))
         End If
         If (p.right = 2) Then
-            xnew = row + p.Wid - row + 3
-            ynew = ysr1 + xsr1 - (ysr1 / 2)
-            grS.FillEllipse(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew, row, ysr1))
-            Draw_Piece_Elipse(grS, xnew, ynew, row, ysr1, cr, sx)
-            grS.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(xnew + row - 2, ynew, row, ysr1))
+            xnew = knob_w + p.Wid - knob_w + 3
+            ynew = knob_h + half_h - (knob_h / 2)
+            grS.FillEllipse(New SolidBrush(Color.Yellow), New Rectangle(xnew, ynew, knob_w, knob_h))
+            Draw_Piece_Elipse(grS, xnew, ynew, knob_w, knob_h, cr, pen_width)
+            grS.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(xnew + knob_w - 2, ynew, knob_w, knob_h))
         End If
 
 
@@ -374,14 +374,14 @@ Public Class MRMain
 
         ' The buffer origin is shifted back by the margin so that the body lands exactly at xds,
         ' yds.
-        Rct1 = New Rectangle(p.xds - row, p.yds - ysr1, Bmp_buf.Width, Bmp_buf.Height)
+        Rct1 = New Rectangle(p.xds - knob_w, p.yds - knob_h, Bmp_buf.Width, Bmp_buf.Height)
 
         gr1.DrawImage(Bmp_buf, Rct1, 0, 0, Bmp_buf.Width, Bmp_buf.Height, GraphicsUnit.Pixel, attr1)
         grS.Dispose() : grX.Dispose() : attr.Dispose() : attr1.Dispose()
 
     End Sub
-    Sub Draw_Piece_Elipse(ByVal grX As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, ByVal cr As System.Drawing.Color, ByVal sx As Integer)
-        grX.DrawEllipse(New Pen(cr, sx), New Rectangle(x, y, w, h))
+    Sub Draw_Piece_Elipse(ByVal grX As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, ByVal cr As System.Drawing.Color, ByVal pen_width As Integer)
+        grX.DrawEllipse(New Pen(cr, pen_width), New Rectangle(x, y, w, h))
 
     End Sub
   

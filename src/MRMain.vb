@@ -24,7 +24,7 @@ Public Class MRMain
     Dim Path_image As String
     Dim Zooms As Integer
 
-    Private Sub MR_PZ_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MRMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' With -1, loops over 0 To dimenx run zero times until a puzzle exists.
         dimenx = -1
         Zooms = 100
@@ -56,7 +56,7 @@ Public Class MRMain
 
         End Try
     End Sub
-    Private Sub b_new_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_new_4.Click
+    Private Sub b_new_4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_new_4.Click
         Call Create_Puzzle(2, 2, False)
 
 
@@ -385,7 +385,7 @@ Public Class MRMain
 
     End Sub
   
-    Private Sub P2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles P_Game.MouseDown
+    Private Sub P_Game_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles P_Game.MouseDown
         Dim cnt As Integer
         Dim xp As Integer
         Dim yp As Integer

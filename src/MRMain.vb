@@ -524,18 +524,18 @@ Public Class MRMain
         Dim ix As Integer
         Dim flgx As Integer
         Dim ptx As OrdX
-        Dim xrange As Integer
+        Dim snap_range As Integer
         Dim deltax, deltay As Integer
         Dim xx, yy As Integer
 
-        xrange = Grid(xs, ys).Hei / 4
+        snap_range = Grid(xs, ys).Hei / 4
         deltax = Grid(xs, ys).Wid
         deltay = Grid(xs, ys).Hei
 
         If xs > 0 Then
             xx = Math.Abs(Grid(xs - 1, ys).xds + deltax - Grid(xs, ys).xds)
             yy = Math.Abs(Grid(xs - 1, ys).yds - Grid(xs, ys).yds)
-            If xx < xrange And yy < xrange Then
+            If xx < snap_range And yy < snap_range Then
                 Grid(xs, ys).xds = Grid(xs - 1, ys).xds + deltax
                 Grid(xs, ys).yds = Grid(xs - 1, ys).yds
             End If
@@ -543,7 +543,7 @@ Public Class MRMain
         If xs < dimenx Then
             xx = Math.Abs(Grid(xs, ys).xds + deltax - Grid(xs + 1, ys).xds)
             yy = Math.Abs(Grid(xs, ys).yds - Grid(xs + 1, ys).yds)
-            If xx < xrange And yy < xrange Then
+            If xx < snap_range And yy < snap_range Then
                 Grid(xs, ys).xds = Grid(xs + 1, ys).xds - deltax
                 Grid(xs, ys).yds = Grid(xs + 1, ys).yds
             End If
@@ -551,7 +551,7 @@ Public Class MRMain
         If ys > 0 Then
             xx = Math.Abs(Grid(xs, ys - 1).xds - Grid(xs, ys).xds)
             yy = Math.Abs(Math.Abs(Grid(xs, ys - 1).yds - Grid(xs, ys).yds) - deltay)
-            If xx < xrange And yy < xrange Then
+            If xx < snap_range And yy < snap_range Then
                 Grid(xs, ys).xds = Grid(xs, ys - 1).xds
                 Grid(xs, ys).yds = Grid(xs, ys - 1).yds + deltay
             End If
@@ -560,7 +560,7 @@ Public Class MRMain
             xx = Math.Abs(Grid(xs, ys + 1).xds - Grid(xs, ys).xds)
             yy = Math.Abs(Math.Abs(Grid(xs, ys + 1).yds - Grid(xs, ys).yds) - deltay)
 
-            If xx < xrange And yy < xrange Then
+            If xx < snap_range And yy < snap_range Then
                 Grid(xs, ys).xds = Grid(xs, ys + 1).xds
                 Grid(xs, ys).yds = Grid(xs, ys + 1).yds - deltay
             End If
@@ -637,10 +637,10 @@ Public Class MRMain
 
     End Sub
 
-    Sub Resize_Picture(ByVal v1 As Integer)
+    Sub Resize_Picture(ByVal zoom As Integer)
         Dim rate As Double
         Try
-            Select Case v1
+            Select Case zoom
                 ' In this mode MAXX serves as a 10 px margin. The longer side fits the panel and
                 ' the other side keeps the aspect ratio. For example, an 800x600 board in a 500 px
                 ' panel becomes 490x368.
@@ -657,7 +657,7 @@ Public Class MRMain
                     P_Game.Width = P_Game.Image.Width
                     P_Game.Height = P_Game.Image.Height
                 Case Else
-                    rate = (v1 / 100)
+                    rate = (zoom / 100)
                     P_Game.Width = P_Game.Image.Width * rate
                     P_Game.Height = P_Game.Image.Height * rate
 

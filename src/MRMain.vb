@@ -167,7 +167,7 @@ Public Class MRMain
             End If
 
 
-            ' The buffers leave a third of a piece around it for the knobs.
+            ' The buffers leave a margin of a third of a piece on each side for the knobs.
             knob_w = Grid(0, 0).Wid / 3
             knob_h = Grid(0, 0).Hei / 3
 
